@@ -186,7 +186,7 @@ Public Class BetterCheckbox
     ''' <value>enum value</value>
     ''' <returns>enum value of the mode the control is set to.</returns>
     <Category("Behavior")> _
-    <Description("Get or set the checked state of the control")> _
+    <Description("Get or set the mode this checkbox functions in.")> _
 Public Property CheckBoxMode() As CBMode
         Get
             Return _cbmode
@@ -204,7 +204,7 @@ Public Property CheckBoxMode() As CBMode
     ''' <value>true or false value, on or off</value>
     ''' <returns>The current state of the checkbox</returns>
     <Category("Behavior")> _
-    <Description("Get or set the mode this checkbox functions in.")> _
+    <Description("Get or set the checked state of the control")> _
     Public Property Checked() As Boolean
         Get
             Return _checked
