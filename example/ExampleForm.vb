@@ -44,7 +44,7 @@ Public Class ExampleForm
 
     Private Sub Watch(ByVal box As BetterCheckbox)
         AddHandler box.Click, Sub() Grid.SelectedObject = box
-        AddHandler box.CheckedChanged, Sub(sender) LastChange.Text = "CheckedChanged: " & CType(sender, BetterCheckbox).Name & ", Checked = " & CType(sender, BetterCheckbox).Checked
+        AddHandler box.CheckedChanged, Sub(sender) LastChange.Text = "CheckedChanged: " & box.Name & ", Checked = " & box.Checked
     End Sub
 
     <STAThread>
