@@ -650,10 +650,9 @@ Public Property CheckBoxMode() As CBMode
 
             For Each bt As BetterCheckbox In Parent.Controls.OfType(Of BetterCheckbox)()
 
-                ' Siblings are matched by Name, so one whose Name equals the sender's is left as
-                ' is. Unchecking them raises their event with Checked False, which does not
-                ' cascade further.
-                If (bt.Name = MyC.Name = False) And (bt.CheckBoxMode = CBMode.RadioButton) Then
+                ' Every sibling but the sender itself is unchecked. Unchecking them raises their
+                ' event with Checked False, which does not cascade further.
+                If (bt IsNot MyC) And (bt.CheckBoxMode = CBMode.RadioButton) Then
                     bt.Checked = False
                 End If
 

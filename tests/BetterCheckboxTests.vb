@@ -141,6 +141,14 @@ Public Class BetterCheckboxTests
         Assert.True(box.Checked)
         Click(radios(1))
         Assert.True(radios(1).Checked)
+
+        ' Radio buttons made at run time all share the empty Name.
+        Dim unnamed As BetterCheckbox() = {New BetterCheckbox With {.CheckBoxMode = BetterCheckbox.CBMode.RadioButton}, New BetterCheckbox With {.CheckBoxMode = BetterCheckbox.CBMode.RadioButton}}
+        Dim group As New Panel
+        group.Controls.AddRange(unnamed)
+        Click(unnamed(0))
+        Click(unnamed(1))
+        Assert.Equal({False, True}, unnamed.Select(Function(r) r.Checked))
     End Sub
 
     <Fact>
