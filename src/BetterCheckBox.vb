@@ -505,8 +505,10 @@ Public Property CheckBoxMode() As CBMode
                 ' Only when glyph and text share the same alignment is the text area moved clear
                 ' of the glyph; otherwise the text uses the whole client rectangle.
                 Case CheckBoxGlyphAlign = 1 And TextAlign = 1, CheckBoxGlyphAlign = 16 And TextAlign = 16, CheckBoxGlyphAlign = 256 And TextAlign = 256
-                    ' Example: a 14 px glyph with a 3 px left margin moves the text 20 px right.
+                    ' Example: a 14 px glyph with a 3 px left margin moves the text 20 px right
+                    ' and makes it 20 px narrower.
                     gRect.X = gRect.X + (sz.Width + (Margin.Left * 2))
+                    gRect.Width = gRect.Width - (sz.Width + (Margin.Left * 2))
                 Case CheckBoxGlyphAlign = 4 And TextAlign = 4, CheckBoxGlyphAlign = 64 And TextAlign = 64, CheckBoxGlyphAlign = 1024 And TextAlign = 1024
                     gRect.Width = gRect.Width - (sz.Width + (Margin.Right * 2))
                 Case CheckBoxGlyphAlign = 512 And TextAlign = 512
