@@ -483,11 +483,18 @@ Public Property CheckBoxMode() As CBMode
             Dim myPoints As PointF() = {New PointF(gRect.Left, gRect.Top), New PointF(gRect.Right, gRect.Top), New PointF(gRect.Left, gRect.Bottom)}
 
 
-            e.Graphics.Transform = New Matrix(rt, myPoints)
+            Dim mymatrix As New Matrix(rt, myPoints)
+            e.Graphics.Transform = mymatrix
             ' The gradient runs at 140 degrees from the glyph color to its darker shade.
-            e.Graphics.FillPath(New LinearGradientBrush(rt, CheckBoxGlyphColor, ForeColorDark, 140), mypath)
+            Dim glyphbrush As New LinearGradientBrush(rt, CheckBoxGlyphColor, ForeColorDark, 140)
+            e.Graphics.FillPath(glyphbrush, mypath)
             ' Resets so later drawing on this Graphics is not mapped through the glyph matrix.
             e.Graphics.ResetTransform()
+            glyphbrush.Dispose()
+            mymatrix.Dispose()
+            mypath.Dispose()
+            sf.Dispose()
+            fnt.Dispose()
         End If
 
         ' Also true when Text is Nothing, so no text is drawn then.
