@@ -423,27 +423,27 @@ Public Property CheckBoxMode() As CBMode
 
         'defining the glyph position
         Dim pt As New Point
-        ' The cases use ContentAlignment flag values; any other value leaves the glyph at (0, 0).
+        ' Any other value leaves the glyph at (0, 0).
         Select Case CheckBoxGlyphAlign
 
-            Case 1 'TopLeft
+            Case ContentAlignment.TopLeft
                 pt = New Point(Margin.Left - 1, Margin.Top - 1)
-            Case 2 'TopCenter
+            Case ContentAlignment.TopCenter
                 pt = New Point(((((ClientSize.Width - (Margin.Left - 1 + (Margin.Right - 1))) - sz.Width) / 2)), Margin.Top - 1)
-            Case 4 'TopRight
+            Case ContentAlignment.TopRight
                 pt = New Point((ClientSize.Width - (Margin.Right - 1) - sz.Width), Margin.Top - 1)
-            Case 16 'MiddleLeft
+            Case ContentAlignment.MiddleLeft
                 ' Middle rows are pushed down 2 px from the true centre.
                 pt = New Point(Margin.Left - 1, ((((Height) - (Margin.Top - 1 + (Margin.Bottom - 1))) - sz.Height) / 2) + 2)
-            Case 32 'MiddleCenter
+            Case ContentAlignment.MiddleCenter
                 pt = New Point(((((ClientSize.Width - (Margin.Left - 1 + (Margin.Right - 1))) - sz.Width) / 2)), ((((ClientSize.Height - (Margin.Top - 1 + (Margin.Bottom - 1))) - sz.Height) / 2) + 2))
-            Case 64 'MiddleRight
+            Case ContentAlignment.MiddleRight
                 pt = New Point((ClientSize.Width - (Margin.Right - 1) - sz.Width), ((((ClientSize.Height - (Margin.Top - 1 + (Margin.Bottom - 1))) - sz.Height) / 2) + 2))
-            Case 256 'BottomLeft
+            Case ContentAlignment.BottomLeft
                 pt = New Point(Margin.Left - 1, ClientSize.Height - (Margin.Bottom - 1) - sz.Height)
-            Case 512 'BottomCenter
+            Case ContentAlignment.BottomCenter
                 pt = New Point(((((ClientSize.Width - (Margin.Left - 1 + (Margin.Right - 1))) - sz.Width) / 2)), ClientSize.Height - (Margin.Bottom - 1) - sz.Height)
-            Case 1024 'BottomRight
+            Case ContentAlignment.BottomRight
                 pt = New Point((ClientSize.Width - (Margin.Right - 1) - sz.Width), ClientSize.Height - (Margin.Bottom - 1) - sz.Height)
         End Select
 
@@ -467,9 +467,9 @@ Public Property CheckBoxMode() As CBMode
                             .LineAlignment = StringAlignment.Center}
 
             Dim mypath As GraphicsPath = New GraphicsPath
-            ' Style 1 is Bold. Size and position here do not matter, because the transform below
-            ' maps the path bounds onto the inset glyph rectangle.
-            mypath.AddString(CheckCodeStrings(CheckBoxGlyphStyle), fnt.FontFamily, 1, sz.Height, pt, sf)
+            ' Size and position here do not matter, because the transform below maps the path
+            ' bounds onto the inset glyph rectangle.
+            mypath.AddString(CheckCodeStrings(CheckBoxGlyphStyle), fnt.FontFamily, FontStyle.Bold, sz.Height, pt, sf)
 
             Dim rt As RectangleF = mypath.GetBounds
 
@@ -511,42 +511,39 @@ Public Property CheckBoxMode() As CBMode
             Select Case True
                 ' Only when glyph and text share the same alignment is the text area moved clear
                 ' of the glyph; otherwise the text uses the whole client rectangle.
-                Case CheckBoxGlyphAlign = 1 And TextAlign = 1, CheckBoxGlyphAlign = 16 And TextAlign = 16, CheckBoxGlyphAlign = 256 And TextAlign = 256
+                Case CheckBoxGlyphAlign = ContentAlignment.TopLeft And TextAlign = ContentAlignment.TopLeft, CheckBoxGlyphAlign = ContentAlignment.MiddleLeft And TextAlign = ContentAlignment.MiddleLeft, CheckBoxGlyphAlign = ContentAlignment.BottomLeft And TextAlign = ContentAlignment.BottomLeft
                     ' Example: a 14 px glyph with a 3 px left margin moves the text 20 px right
                     ' and makes it 20 px narrower.
                     gRect.X = gRect.X + (sz.Width + (Margin.Left * 2))
                     gRect.Width = gRect.Width - (sz.Width + (Margin.Left * 2))
-                Case CheckBoxGlyphAlign = 4 And TextAlign = 4, CheckBoxGlyphAlign = 64 And TextAlign = 64, CheckBoxGlyphAlign = 1024 And TextAlign = 1024
+                Case CheckBoxGlyphAlign = ContentAlignment.TopRight And TextAlign = ContentAlignment.TopRight, CheckBoxGlyphAlign = ContentAlignment.MiddleRight And TextAlign = ContentAlignment.MiddleRight, CheckBoxGlyphAlign = ContentAlignment.BottomRight And TextAlign = ContentAlignment.BottomRight
                     gRect.Width = gRect.Width - (sz.Width + (Margin.Right * 2))
-                Case CheckBoxGlyphAlign = 512 And TextAlign = 512
+                Case CheckBoxGlyphAlign = ContentAlignment.BottomCenter And TextAlign = ContentAlignment.BottomCenter
                     gRect.Height = gRect.Height - (sz.Height + (Margin.Bottom * 2))
-                Case CheckBoxGlyphAlign = 2 And TextAlign = 2
+                Case CheckBoxGlyphAlign = ContentAlignment.TopCenter And TextAlign = ContentAlignment.TopCenter
                     gRect.Y = gRect.Y + (sz.Height + (Margin.Top * 2))
             End Select
 
-            ' Builds TextFormatFlags from bit values: 1 HorizontalCenter, 2 Right, 4
-            ' VerticalCenter, 8 Bottom. Adding works because these bits do not overlap each other
-            ' or SingleLine/WordBreak.
             Select Case TextAlign
 
-                Case 1 'TopLeft
-                    myTextFlags = myTextFlags + 0 + 0
-                Case 2 'TopCenter
-                    myTextFlags = myTextFlags + 0 + 1
-                Case 4 'TopRight
-                    myTextFlags = myTextFlags + 0 + 2
-                Case 16 'MiddleLeft
-                    myTextFlags = myTextFlags + 4 + 0
-                Case 32 'MiddleCenter
-                    myTextFlags = myTextFlags + 4 + 1
-                Case 64 'MiddleRight
-                    myTextFlags = myTextFlags + 4 + 2
-                Case 256 'BottomLeft
-                    myTextFlags = myTextFlags + 8 + 0
-                Case 512 'BottomCenter
-                    myTextFlags = myTextFlags + 8 + 1
-                Case 1024 'BottomRight
-                    myTextFlags = myTextFlags + 8 + 2
+                Case ContentAlignment.TopLeft
+                    myTextFlags = myTextFlags Or TextFormatFlags.Top Or TextFormatFlags.Left
+                Case ContentAlignment.TopCenter
+                    myTextFlags = myTextFlags Or TextFormatFlags.Top Or TextFormatFlags.HorizontalCenter
+                Case ContentAlignment.TopRight
+                    myTextFlags = myTextFlags Or TextFormatFlags.Top Or TextFormatFlags.Right
+                Case ContentAlignment.MiddleLeft
+                    myTextFlags = myTextFlags Or TextFormatFlags.VerticalCenter Or TextFormatFlags.Left
+                Case ContentAlignment.MiddleCenter
+                    myTextFlags = myTextFlags Or TextFormatFlags.VerticalCenter Or TextFormatFlags.HorizontalCenter
+                Case ContentAlignment.MiddleRight
+                    myTextFlags = myTextFlags Or TextFormatFlags.VerticalCenter Or TextFormatFlags.Right
+                Case ContentAlignment.BottomLeft
+                    myTextFlags = myTextFlags Or TextFormatFlags.Bottom Or TextFormatFlags.Left
+                Case ContentAlignment.BottomCenter
+                    myTextFlags = myTextFlags Or TextFormatFlags.Bottom Or TextFormatFlags.HorizontalCenter
+                Case ContentAlignment.BottomRight
+                    myTextFlags = myTextFlags Or TextFormatFlags.Bottom Or TextFormatFlags.Right
 
             End Select
 
