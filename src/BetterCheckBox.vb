@@ -384,7 +384,6 @@ Public Property CheckBoxMode() As CBMode
         If gg < 0 Then gg = 0
         If bb < 0 Then bb = 0
         Dim ForeColorDark As Color = (Color.FromArgb(rr, gg, bb))
-        Dim gradientbrush1 As PathGradientBrush = Nothing
 
         'set the graphics options manually again.
         e.Graphics.SmoothingMode = SmoothingMode.HighQuality
@@ -547,7 +546,6 @@ Public Property CheckBoxMode() As CBMode
 
             End Select
 
-            Dim SZZ As Size = TextRenderer.MeasureText(e.Graphics, Text, Font, gRect.Size, myTextFlags)
             TextRenderer.DrawText(e.Graphics, MyBase.Text, Font, gRect, ForeColor, myTextFlags)
         End If
 
